@@ -1,6 +1,6 @@
 Partial Public Class OESLSUpdt
     Inherits System.Windows.Forms.Form
-    Private Sub cmdsav_Click(sender As Object, e As System.EventArgs)
+    Private Sub cmdsav_Click(sender As Object, e As System.EventArgs) Handles cmdSav.Click
         spercode.Text = sperdesc.SelectedValue
         RefrTotal()
         misErrors = 0
@@ -151,7 +151,6 @@ Partial Public Class OESLSUpdt
                 If IsDBNull(DataGridView1.Rows(Sr_No).Cells("itemcode").Value) Then Continue For
                 mtranno = Val(DataGridView1.Rows(Sr_No).Cells(0).Value)
                 Btch_No = ""
-                mtranno = mtranno + 1
                 Tmp_Query = Tmp_Query & "Insert Into ictran" + sYearTag + "(brancode,vochtype,vochno,tranno,"
                 Tmp_Query = Tmp_Query & "vochdate,locacode,itemcode,itemdesc,batchid,pkngunit,"
                 Tmp_Query = Tmp_Query & "qty,qtyc,qtyp,rate,amount,"

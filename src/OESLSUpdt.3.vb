@@ -16,14 +16,14 @@ Partial Public Class OESLSUpdt
     Friend WithEvents Panel2 As System.Windows.Forms.Panel
     Friend WithEvents Panel4 As System.Windows.Forms.Panel
 
-    Private Sub cmdrev_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub cmdrev_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdRev.Click
         CurRec = Nothing
         ' Resetting both flags to 0 puts the form back in browse mode before the record is
         ' reloaded.
         AddMode = Nothing
         InitReco()
     End Sub
-    Private Sub cmdFind_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdFind_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdFind.Click
         Dim mstr_rep$
         ' The first tab is brought forward so the loaded voucher's details are visible.
         TabControl1.SelectedTab = TabPage1
@@ -36,7 +36,7 @@ Partial Public Class OESLSUpdt
             InitReco()
         End If
     End Sub
-    Private Sub cmdPrev_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdPrev_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdPrev.Click
         Dim rs As Data.DataTable
         Dim mchqno$
         TabControl1.SelectedTab = TabPage1
@@ -58,7 +58,7 @@ rtn:    If Len(Trim(mchqno)) <> 0 Then
             InitReco()
         End If
     End Sub
-    Private Sub cmdNext_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdNext_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdNext.Click
         Dim rs As Data.DataTable
         Dim mchqno$
         TabControl1.SelectedTab = TabPage1
@@ -80,19 +80,19 @@ rtn:
         End If
 
     End Sub
-    Private Sub cartamnt_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub cartamnt_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cartamnt.TextChanged
         ' The total is recomputed only while editing. Text filled in during browse mode does not
         ' trigger RefrTotal.
         If AddMode < 1 Then Exit Sub
         RefrTotal()
     End Sub
-    Private Sub h_corrcode_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub h_corrcode_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles h_corrcode.Click
         ' The account picker is available only in edit mode.
         If AddMode < 1 Then Exit Sub
         corrcode.Text = HelpShow("acctcode", Me.Name, corrcode.Text, "acctcode", "")
         corrcode.Focus()
     End Sub
-    Private Sub corrcode_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub corrcode_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles corrcode.KeyDown
         If AddMode < 1 Then Exit Sub
         ' Only F2 opens the account picker. Every other key passes through untouched.
         If e.KeyCode <> Keys.F2 Then Exit Sub
@@ -100,7 +100,7 @@ rtn:
         corrcode.Focus()
 
     End Sub
-    Private Sub corrcode_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub corrcode_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles corrcode.LostFocus
         Dim rs As Data.DataTable
         ' Account lookup runs only in edit mode, so browsing past a voucher never rewrites its
         ' party details.
@@ -127,7 +127,7 @@ rtn:
             End If
         End If
     End Sub
-    Private Sub OEUpdtSLS_Resize(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OEUpdtSLS_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
         ' Layout errors during resize are ignored. On Error GoTo 0 below restores normal error
         ' handling for the rest of the handler.
         On Error Resume Next
@@ -142,7 +142,7 @@ rtn:
         DataGridView1.Left = 0
         On Error GoTo 0
     End Sub
-    Private Sub BAdd1_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub BAdd1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BAdd1.Click
         ' Any error while filling the new row is ignored, and the row is kept with whatever was
         ' set before the error.
         On Error Resume Next
@@ -158,7 +158,7 @@ rtn:
         On Error GoTo 0
         DataGridView1.Focus()
     End Sub
-    Private Sub BDel1_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub BDel1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BDel1.Click
         On Error Resume Next
         ' CurrentRow is Nothing when the grid is empty. The resulting error is swallowed by On
         ' Error Resume Next, and nothing is removed.

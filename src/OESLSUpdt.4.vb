@@ -1,7 +1,6 @@
 Imports System
 Imports System.Drawing.Color
 Imports System.Windows.Forms
-Imports System.Windows.Forms.DataGridViewCellStyle
 Imports CrystalDecisions.CrystalReports.Engine
 Imports CrystalDecisions.Shared
 
@@ -11,7 +10,6 @@ Partial Public Class OESLSUpdt
 
     Friend WithEvents unitwt As System.Windows.Forms.TextBox
 
-    Dim mlocadesc_defa As String
     ''' <summary>
     ''' Reloads the grid from the saved lines of the voucher in brancode, vochtype and vochno, in
     ''' tranno order.
@@ -47,7 +45,7 @@ Partial Public Class OESLSUpdt
     ''' Copies the current row's codes into the detail boxes and refreshes stock. Any error, such as
     ''' having no current row, is ignored.
     ''' </summary>
-    Private Sub DataGridView1_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub DataGridView1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataGridView1.Click
         On Error Resume Next
 
         ' Nothing happens unless AddMode is 1 or more.
@@ -60,7 +58,7 @@ Partial Public Class OESLSUpdt
         ShowStock()
         On Error GoTo 0
     End Sub
-    Private Sub DataGridView1_DataError(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewDataErrorEventArgs)
+    Private Sub DataGridView1_DataError(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewDataErrorEventArgs) Handles DataGridView1.DataError
         ' Cancelling here keeps bad cell values from raising the grid's default error dialog.
         e.Cancel = True
     End Sub
@@ -68,7 +66,7 @@ Partial Public Class OESLSUpdt
     ''' Clicks on the H_ lookup columns open a picker, validate the code and refresh the stock
     ''' colour. An item pick also reprices the row.
     ''' </summary>
-    Private Sub DataGridView1_CellClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub DataGridView1_CellClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView1.CellClick
         Dim ds, ds1, ds3 As DataTable
         If AddMode < 1 Then Exit Sub
 
@@ -239,7 +237,7 @@ Partial Public Class OESLSUpdt
     ''' F2 on the code columns opens the same pickers as the H_ columns, but no validation, pricing
     ''' or stock colouring follows.
     ''' </summary>
-    Private Sub DataGridView1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub DataGridView1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles DataGridView1.KeyDown
         If AddMode < 1 Then Exit Sub
 
         Select Case e.KeyCode

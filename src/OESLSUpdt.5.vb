@@ -13,7 +13,7 @@ Partial Public Class OESLSUpdt
     ''' are converted between total and carton/piece counts, amounts are recalculated and the stock
     ''' highlight is reset.
     ''' </summary>
-    Private Sub DataGridView1_CellEndEdit(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub DataGridView1_CellEndEdit(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView1.CellEndEdit
         ' In any other AddMode nothing in the row is recalculated, and only RefrTotal runs.
         If AddMode >= eRecPosn.recNone Then
             If DataGridView1.ReadOnly = False And DataGridView1.RowCount > 0 Then

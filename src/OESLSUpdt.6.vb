@@ -14,7 +14,7 @@ Partial Public Class OESLSUpdt
 
     Friend WithEvents tnetamnt As System.Windows.Forms.TextBox
 
-    Private Sub DataGridView1_UserDeletedRow(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewRowEventArgs)
+    Private Sub DataGridView1_UserDeletedRow(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewRowEventArgs) Handles DataGridView1.UserDeletedRow
         RefrTotal()
     End Sub
 
@@ -184,6 +184,15 @@ Partial Public Class OESLSUpdt
 
         Me.Cursor = Cursors.Default
 
+        ' Any destination but the viewer (1) writes the invoice table to an .xls file the user
+        ' chooses.
+        If destout <> 1 Then
+            Using dialog As New SaveFileDialog With {.Filter = "Excel files (*.xls)|*.xls", .FileName = Trim(vochno.Text) & ".xls"}
+                If dialog.ShowDialog() = DialogResult.OK Then IO.File.WriteAllText(dialog.FileName, ConvertToHtmlFile_with_Images())
+            End Using
+            Exit Sub
+        End If
+
         Dim rptdoc As OEPrntSLS
 
         rptdoc = New OEPrntSLS
@@ -210,7 +219,7 @@ Partial Public Class OESLSUpdt
 
     End Sub
 
-    Private Sub cmdPrvw_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdPrvw_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdInvcs.Click
         RefrPrnt(1)
     End Sub
 
@@ -220,18 +229,18 @@ Partial Public Class OESLSUpdt
         RefrTotal()
     End Sub
 
-    Private Sub sperdesc_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub sperdesc_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles sperdesc.SelectedIndexChanged
         ' The salesperson code only follows the combo box when AddMode is 1 or more.
         If AddMode < 1 Then Exit Sub
         spercode.Text = sperdesc.SelectedValue
     End Sub
 
 
-    Private Sub ExitToolStripMenuItem2_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ExitToolStripMenuItem2_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ExitToolStripMenuItem2.Click
         Me.Close()
     End Sub
 
-    Private Sub ExitToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ExitToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ExitToolStripMenuItem.Click
         Me.Close()
     End Sub
 
@@ -364,7 +373,7 @@ Partial Public Class OESLSUpdt
 
     End Sub
 
-    Private Sub cmdSwBranch_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdSwBranch_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSwBranch.Click
         Dim sql As String
 
         ' The branch can only be switched when AddMode is below 1.
@@ -384,7 +393,7 @@ Partial Public Class OESLSUpdt
     End Sub
 
 
-    Private Sub cmdext_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub cmdext_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdExt.Click
         Me.Close()
     End Sub
 

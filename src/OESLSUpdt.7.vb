@@ -365,7 +365,7 @@ Partial Public Class OESLSUpdt
     ''' VariantType.Empty is 0, so totals are only recomputed while AddMode holds a value of 1 or
     ''' more.
     ''' </summary>
-    Private Sub invdiscp_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub invdiscp_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles invdiscp.TextChanged
         If AddMode >= 1 Then
             RefrTotal()
         End If
@@ -375,7 +375,7 @@ Partial Public Class OESLSUpdt
     ''' Guarded by the same AddMode test as the percentage handler, so both discount inputs refresh
     ''' the totals under the same condition.
     ''' </summary>
-    Private Sub invdisca_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub invdisca_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles invdisca.TextChanged
         If AddMode >= 1 Then
             RefrTotal()
         End If
@@ -385,7 +385,7 @@ Partial Public Class OESLSUpdt
     ''' Loads the current voucher's header and lines and shows them as a delivery challan in a modal
     ''' Crystal Reports viewer.
     ''' </summary>
-    Private Sub cmdPrintDC_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdPrintDC_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdPrintDC.Click
 
         TabControl1.SelectedTab = TabPage1
         Me.Cursor = Cursors.AppStarting

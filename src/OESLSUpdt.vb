@@ -379,7 +379,7 @@ Partial Public Class OESLSUpdt
         End If
     End Sub
 
-    Private Sub cmdNew_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub cmdNew_Click(sender As System.Object, e As System.EventArgs) Handles cmdNew.Click
         TabControl1.SelectedTab = TabPage1
         ' New works only from browsing. CurRec Empty marks the record as not yet saved.
         If AddMode = VariantType.Empty Then
@@ -389,7 +389,7 @@ Partial Public Class OESLSUpdt
         End If
     End Sub
 
-    Private Sub cmdEdt_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub cmdEdt_Click(sender As System.Object, e As System.EventArgs) Handles cmdEdt.Click
         TabControl1.SelectedTab = TabPage1
         ' Edit keeps CurRec, so the loaded record stays the one being changed.
         If AddMode = VariantType.Empty Then
@@ -402,7 +402,7 @@ Partial Public Class OESLSUpdt
     ''' This does not delete the order. It flags its rows as cancelled and rebuilds its stock
     ''' entries.
     ''' </summary>
-    Private Sub cmdDel_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub cmdDel_Click(sender As System.Object, e As System.EventArgs) Handles cmdDel.Click
         TabControl1.SelectedTab = TabPage1
         If AddMode = VariantType.Empty Then
             Dim vochdate1 As Date
