@@ -20,7 +20,9 @@ Partial Public Class OESLSUpdt
                 txtMessage.Text = " "
                 With DataGridView1
                     If UCase(DataGridView1.Columns(.CurrentCell.ColumnIndex).Name) = "LOCACODE" Then
-                        If DataGridView1.CurrentRow.Cells("locacode").Value = "?" Then
+                        ' Under Mono an edited cell keeps the type of its earlier value (Add-Row puts a
+                        ' number here), so the "?" test compares the text.
+                        If Convert.ToString(DataGridView1.CurrentRow.Cells("locacode").Value) = "?" Then
                             ' A "?" in the cell opens the help list and replaces the cell with the
                             ' code chosen there.
                             DataGridView1.CurrentRow.Cells("locacode").Value = HelpModule.HelpShow("locacode", Me.Name, "", "locacode", "")
@@ -95,7 +97,7 @@ Partial Public Class OESLSUpdt
 
                     ElseIf UCase(DataGridView1.Columns(.CurrentCell.ColumnIndex).Name) = "ITEMCODE" Then
 
-                        If DataGridView1.CurrentRow.Cells("itemcode").Value = "?" Then
+                        If Convert.ToString(DataGridView1.CurrentRow.Cells("itemcode").Value) = "?" Then
                             DataGridView1.CurrentRow.Cells("itemcode").Value = HelpModule.HelpShow("itemcode", Me.Name, "", "itemcode", "")
                         End If
 
