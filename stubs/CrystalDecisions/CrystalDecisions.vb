@@ -32,8 +32,8 @@ Namespace CrystalDecisions.Windows.Forms
     Public Class CrystalReportViewer
         Inherits UserControl
 
-        Private ReadOnly mRowsGrid As New DataGridView With {.Dock = DockStyle.Fill, .ReadOnly = True, .Name = "Rows"}
-        Private ReadOnly mParamGrid As New DataGridView With {.Dock = DockStyle.Bottom, .Height = 120, .ReadOnly = True, .Name = "Parameters"}
+        Private ReadOnly mRowsGrid As New DataGridView With {.Dock = DockStyle.Fill, .ReadOnly = True, .AllowUserToAddRows = False, .Name = "Rows"}
+        Private ReadOnly mParamGrid As New DataGridView With {.Dock = DockStyle.Bottom, .Height = 120, .ReadOnly = True, .AllowUserToAddRows = False, .Name = "Parameters"}
         Private mSource As Object
 
         Public Sub New()
