@@ -10,7 +10,7 @@ Public Module ADGLLink
         Dim prefix As String = Format(vochdate, "yyMM")
         Dim last As DataTable = QueryTable("select max(vochno) from glmast where brancode=@p0 and vochtype=@p1 and vochno like @p2", Val(brancode), vochtype, prefix & "____")
         Dim lastNo As Integer = 0
-        If last.Rows.Count > 0 AndAlso Not IsDBNull(last.Rows(0)(0)) Then lastNo = Val(Right(last.Rows(0)(0), 4))
+        If Not IsDBNull(last.Rows(0)(0)) Then lastNo = Val(Right(last.Rows(0)(0), 4))
         Return prefix & Format(lastNo + 1, "0000")
     End Function
 

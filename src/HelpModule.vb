@@ -31,7 +31,6 @@ Public Module HelpModule
         Using dialog As New HelpDialog(rows)
             dialog.Text = "Select " & key
             If dialog.ShowDialog() <> DialogResult.OK OrElse dialog.Chosen Is Nothing Then Return ""
-            If Not rows.Columns.Contains(returnField) Then Return ""
             Return Convert.ToString(dialog.Chosen(returnField))
         End Using
     End Function
