@@ -118,11 +118,11 @@ rtn:
                     prtyname.Text = IIf(IsDBNull(rs.Rows(0)("acctdesc")), "", rs.Rows(0)("acctdesc"))
                     address.Text = IIf(IsDBNull(rs.Rows(0)("address")), "", rs.Rows(0)("address"))
                     telno.Text = IIf(IsDBNull(rs.Rows(0)("telno")), "", rs.Rows(0)("telno"))
-                End If
-            Else
-                If Len(Trim(corrcode.Text)) <> 0 And AddMode >= 1 Then
-                    MsgBox("Invalid Code, Please re-enter correct one!")
-                    corrcode.Focus()
+                Else
+                    If Len(Trim(corrcode.Text)) <> 0 And AddMode >= 1 Then
+                        MsgBox("Invalid Code, Please re-enter correct one!")
+                        corrcode.Focus()
+                    End If
                 End If
             End If
         End If

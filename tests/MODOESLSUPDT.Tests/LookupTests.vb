@@ -36,8 +36,12 @@ Public Class LookupTests
         Assert.Equal("C001", Form.corrcode.Text)
 
         Form.corrcode.Text = "X999"
-        Raise(Form.corrcode, "OnLostFocus", EventArgs.Empty)
+        Using answers As New ModalAnswers(Reply(DialogResult.OK))
+            Form.remarks.Focus()
+            Assert.Equal({"Invalid Code, Please re-enter correct one!"}, answers.Texts)
+        End Using
         Assert.Equal({"", "", ""}, {Form.prtyname.Text, Form.address.Text, Form.telno.Text})
+        Form.cmdRev.PerformClick()
     End Sub
 
     <Fact>
