@@ -294,13 +294,14 @@ Partial Public Class OESLSUpdt
                                 nLCBQty = 0
                                 nQtyc = 0
                                 nQtyp = lqty
-                            ' BOX divides qty by packsize, keeps the whole cartons, and leaves the
-                            ' remainder in nQtyp as a fraction of a carton. Example: qty 30 with
-                            ' packsize 10 gives 3 cartons and 0.
+                            ' BOX divides qty by packsize, keeps the whole cartons, and turns the
+                            ' leftover part of a carton into pieces. Example: qty 35 with
+                            ' packsize 10 gives 3 cartons and 5 pieces.
                             Case "BOX"
                                 nLCBQty = 0
                                 nQtyc = Math.Round(calcDiv(lqty, mPackSz), 3)
                                 nQtyp = nQtyc - Int(nQtyc)
+                                nQtyp = Math.Round(nQtyp * mPackSz, 3)
                                 nQtyc = Int(nQtyc)
 
                         End Select

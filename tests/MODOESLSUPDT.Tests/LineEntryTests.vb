@@ -56,6 +56,7 @@ Public Class LineEntryTests
     <InlineData("1002", "30", 0, 30, "2", 54)>
     <InlineData("1003", "2", 0, 2, "1", 3)>
     <InlineData("1004", "30", 3, 0, "1", 10)>
+    <InlineData("1004", "25", 2, 5, "1", 15)>
     Public Sub PackingUnitsSplitQtyAndBoxesRebuildIt(ByVal item As String, ByVal qty As String, ByVal boxes As Double, ByVal pieces As Double, ByVal typedBoxes As String, ByVal rebuilt As Double)
         NewInvoice()
         NewLine(item, qty)
