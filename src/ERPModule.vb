@@ -48,10 +48,11 @@ Public Module ERPModule
         Application.Run(New OESLSUpdt)
     End Sub
 
-    ''' <summary>Runs a query whose values travel as parameters @p0, @p1, ...</summary>
+    ''' <summary>Runs a query whose values travel as parameters @p0, @p1, ...; isnull and select top N
+    ''' are taken as the data library takes them.</summary>
     Friend Function QueryTable(ByVal sql As String, ByVal ParamArray values As Object()) As DataTable
         Dim table As New DataTable
-        Using adapter As New MySqlDataAdapter(sql, dsnCompStr)
+        Using adapter As New MySqlDataAdapter(ToMariaDb(sql), dsnCompStr)
             For i As Integer = 0 To values.Length - 1
                 adapter.SelectCommand.Parameters.AddWithValue("@p" & i, values(i))
             Next

@@ -395,11 +395,11 @@ Partial Public Class OESLSUpdt
 
         sSqlString = ""
         ' The company details become constant columns on every row, so the report reads them from
-        ' the same data source as the lines.
-        sSqlString = "select '" & scompnameprint & "' as distname,"
-        sSqlString = sSqlString & "'" & sCompaddr & "' as distaddr,'" & sComptelno & "' as disttel,"
-        sSqlString = sSqlString & "'" & sCompUrl & "' as url,'" & sCompemailid & "' as emailid,"
-        sSqlString = sSqlString & "'" & sCompgstno & "' as sregno,'" & sCompntnno & "' as ntnno,"
+        ' the same data source as the lines. They travel as the parameters @p0 to @p6.
+        sSqlString = "select @p0 as distname,"
+        sSqlString = sSqlString & "@p1 as distaddr,@p2 as disttel,"
+        sSqlString = sSqlString & "@p3 as url,@p4 as emailid,"
+        sSqlString = sSqlString & "@p5 as sregno,@p6 as ntnno,"
 
         sSqlString = sSqlString & "a.vochtype,a.vochno,a.vochdate,a.refno,a.refdate,a.remarks,"
         sSqlString = sSqlString & "a.sinvtype,a.sinvno,a.sinvno as sorderno,a.sinvno as refno,"
@@ -433,7 +433,7 @@ Partial Public Class OESLSUpdt
 
         ' This replaces the form-level dtTable, which ConvertToHtmlFile_with_Images also reads.
         ' Whichever query ran last decides what that method finds.
-        dtTable = getdata(dsnCompType, dsnCompStr, sSqlString)
+        dtTable = QueryTable(sSqlString, scompnameprint, sCompaddr, sComptelno, sCompUrl, sCompemailid, sCompgstno, sCompntnno)
         ' No rows means no glmast record matched the branch, type and number, because lines alone
         ' cannot produce a row here.
         If dtTable.Rows.Count <= 0 Then

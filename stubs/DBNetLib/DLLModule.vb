@@ -50,7 +50,7 @@ Namespace DBNetLib
 
         ''' <summary>isnull(a,b) becomes ifnull(a,b); select top N gets limit N, and a top N
         ''' subquery inside in (...) is wrapped as a derived table.</summary>
-        Friend Function ToMariaDb(ByVal sSql As String) As String
+        Public Function ToMariaDb(ByVal sSql As String) As String
             sSql = Regex.Replace(sSql, "\bisnull\s*\(", "ifnull(", RegexOptions.IgnoreCase)
             Dim top As Match = Regex.Match(sSql, "\bselect\s+top\s+(\d+)\s+", RegexOptions.IgnoreCase)
             While top.Success

@@ -33,6 +33,8 @@ Public Class PrintTests
         Dim report As Tuple(Of DataTable, String()) = Shown(Form.cmdPrintDC)
         Assert.Equal({"1:1001:20", "2:1002:24"}, report.Item1.Rows.Cast(Of DataRow).Select(Function(r) r("tranno") & ":" & r("itemcode") & ":" & CDbl(r("qty"))).ToArray())
         Assert.Empty(report.Item2)
+        scompnameprint = "Ali's Tiles"
+        Assert.Equal("Ali's Tiles", CStr(Shown(Form.cmdPrintDC).Item1.Rows(0)("distname")))
     End Sub
 
     <Fact>
