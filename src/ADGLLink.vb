@@ -8,7 +8,7 @@ Public Module ADGLLink
     ''' </summary>
     Public Function ChckGLVno(ByVal vochdate As Date, ByVal vochtype As String, ByVal brancode As String) As String
         Dim prefix As String = Format(vochdate, "yyMM")
-        Dim last As DataTable = QueryTable("select max(vochno) from glmast where brancode=@p0 and vochtype=@p1 and vochno like @p2", Val(brancode), vochtype, prefix & "____")
+        Dim last As DataTable = QueryTable("select max(vochno) from glmast" & sYearTag & " where brancode=@p0 and vochtype=@p1 and vochno like @p2", Val(brancode), vochtype, prefix & "____")
         Dim lastNo As Integer = 0
         If Not IsDBNull(last.Rows(0)(0)) Then lastNo = Val(Right(last.Rows(0)(0), 4))
         Return prefix & Format(lastNo + 1, "0000")
@@ -21,15 +21,15 @@ Public Module ADGLLink
     ''' </summary>
     Public Sub GenrGLLink(ByVal brancode As String, ByVal vochtype As String, ByVal vochno As String)
         RemoveGLLink(brancode, vochtype, vochno)
-        Const post As String = "insert into gltran(brancode,vochtype,vochno,vochdate,tranno,acctcode,narration,dramount,cramount,iscancel) " &
+        Const post As String = "insert into gltran{3}(brancode,vochtype,vochno,vochdate,tranno,acctcode,narration,dramount,cramount,iscancel) " &
             "select a.brancode,a.vochtype,a.vochno,a.vochdate,@p3,{0},concat(a.vochtype,' ',a.vochno),{1},{2},0 " &
-            "from glmast a left join adsetup s on s.brancode=a.brancode where a.brancode=@p0 and a.vochtype=@p1 and a.vochno=@p2"
-        ExecParams(String.Format(post, "a.corrcode", "a.salesamnt", "0"), Val(brancode), vochtype, vochno, 1)
-        ExecParams(String.Format(post, "s.salesacct", "0", "a.salesamnt"), Val(brancode), vochtype, vochno, 2)
+            "from glmast{3} a left join adsetup s on s.brancode=a.brancode where a.brancode=@p0 and a.vochtype=@p1 and a.vochno=@p2"
+        ExecParams(String.Format(post, "a.corrcode", "a.salesamnt", "0", sYearTag), Val(brancode), vochtype, vochno, 1)
+        ExecParams(String.Format(post, "s.salesacct", "0", "a.salesamnt", sYearTag), Val(brancode), vochtype, vochno, 2)
     End Sub
 
     ''' <summary>Removes the voucher's postings.</summary>
     Public Sub RemoveGLLink(ByVal brancode As String, ByVal vochtype As String, ByVal vochno As String)
-        ExecParams("delete from gltran where brancode=@p0 and vochtype=@p1 and vochno=@p2", Val(brancode), vochtype, vochno)
+        ExecParams("delete from gltran" & sYearTag & " where brancode=@p0 and vochtype=@p1 and vochno=@p2", Val(brancode), vochtype, vochno)
     End Sub
 End Module

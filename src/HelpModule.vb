@@ -12,15 +12,15 @@ Public Module HelpModule
         Dim rows As DataTable
         Select Case LCase(key)
             Case "vochno"
-                rows = QueryTable("select vochno, prtyname from glmast where vochtype=@p0 order by vochno", value)
+                rows = QueryTable("select vochno, prtyname from glmast" & sYearTag & " where vochtype=@p0 order by vochno", value)
             Case "squoteno"
-                rows = QueryTable("select vochno, prtyname from glmast where vochtype=@p0 and brancode=@p1 and (iscancel is null or iscancel<=0) order by vochno", "SQT", Val(value))
+                rows = QueryTable("select vochno, prtyname from glmast" & sYearTag & " where vochtype=@p0 and brancode=@p1 and (iscancel is null or iscancel<=0) order by vochno", "SQT", Val(value))
             Case "acctcode"
-                rows = QueryTable("select distinct acctcode, acctdesc from glaccts order by acctcode")
+                rows = QueryTable("select distinct acctcode, acctdesc from glaccts" & sYearTag & " order by acctcode")
             Case "locacode"
-                rows = QueryTable("select locacode, locadesc from icloca where (iscancel is null or iscancel<=0) order by locacode")
+                rows = QueryTable("select locacode, locadesc from icloca" & sYearTag & " where (iscancel is null or iscancel<=0) order by locacode")
             Case "itemcode"
-                rows = QueryTable("select itemcode, itemdesc from icitems where (iscancel is null or iscancel<=0) order by itemcode")
+                rows = QueryTable("select itemcode, itemdesc from icitems" & sYearTag & " where (iscancel is null or iscancel<=0) order by itemcode")
             Case "unitcode"
                 rows = QueryTable("select unitcode, unitdesc from icunits order by unitcode")
             Case "brancode"

@@ -84,9 +84,9 @@ Partial Public Class OESLSUpdt
         End If
         mQuery = "brancode=" & Val(brancode.Text) & " and  vochtype='" & SqlText(Trim(vochtype.Text)) & "' "
         mQuery = mQuery & "and vochno='" & SqlText(Trim(vochno.Text)) & "' "
-        If check_tranexist(dsnCompType, dsnCompStr, "glmast", mQuery) Then
+        If check_tranexist(dsnCompType, dsnCompStr, "glmast" + sYearTag, mQuery) Then
         Else
-            mQuery = "Insert Into glmast(brancode,vochtype,vochno,"
+            mQuery = "Insert Into glmast" + sYearTag + "(brancode,vochtype,vochno,"
             mQuery = mQuery & "iscancel,cancuser,cancdate,entruser,entrdate) "
             mQuery = mQuery & "" _
                   & "Values(" & Val(brancode.Text) & ",'" & SqlText(vochtype.Text) & "',"
@@ -327,7 +327,7 @@ Partial Public Class OESLSUpdt
                 Tmp_Rate = Math.Round(calcDiv(Val(DataGridView1.Rows(er1).Cells("netamnt").Value), Val(DataGridView1.Rows(er1).Cells("qty").Value)), 4)
                 If Loccde <> 0 And Itmcde <> 0 And GtQty <> 0 Then
                     asgnamnt = 0
-                    mQuery = "select sum(batchqty) as batchqty from ictrancons" & _
+                    mQuery = "select sum(batchqty) as batchqty from ictrancons" & sYearTag & _
                             " Where iscancel=1 "
                     mQuery = mQuery & "and brancode=" & Val(brancode.Text) & " and vochtype='" & SqlText(vochtype.Text) & "' and vochno='" & SqlText(vochno.Text) & "' "
                     mQuery = mQuery & "and locacode=" & Loccde & " and itemcode=" & Itmcde & " "
@@ -340,7 +340,7 @@ Partial Public Class OESLSUpdt
                         End If
                     End If
                     If asgnamnt = GtQty Then
-                        mQuery = "update ictrancons set vochdate='" & Format(vochdate.Value, DLLModule.sDtQuery) & "'" & ","
+                        mQuery = "update ictrancons" & sYearTag & " set vochdate='" & Format(vochdate.Value, DLLModule.sDtQuery) & "'" & ","
                         mQuery = mQuery & "iscancel=0 where brancode=" & Val(brancode.Text) & " "
                         mQuery = mQuery & "and vochtype='" & SqlText(vochtype.Text) & "' and vochno='" & SqlText(vochno.Text) & "' "
                         mQuery = mQuery & "and locacode=" & Loccde & " and itemcode=" & Itmcde & " "
@@ -372,7 +372,7 @@ Partial Public Class OESLSUpdt
                                     If avlstk > CumQty Then
                                         avlstk = CumQty
                                     End If
-                                    mQuery = "Insert Into ictrancons(brancode,vochdate,vochtype,vochno,locacode,itemcode,tranno,batchid,"
+                                    mQuery = "Insert Into ictrancons" & sYearTag & "(brancode,vochdate,vochtype,vochno,locacode,itemcode,tranno,batchid,"
                                     mQuery = mQuery & "consentry,batchqty,batchrate,batchamnt,"
                                     mQuery = mQuery & "iscancel) "
                                     mQuery = mQuery & "" _

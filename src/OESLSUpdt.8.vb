@@ -7,7 +7,7 @@ Partial Public Class OESLSUpdt
         mCurrDate = Today
         sperdesc.DisplayMember = "acctdesc"
         sperdesc.ValueMember = "acctcode"
-        sperdesc.DataSource = QueryTable("select distinct acctcode, acctdesc from glaccts where isspers=1 order by acctdesc")
+        sperdesc.DataSource = QueryTable("select distinct acctcode, acctdesc from glaccts" & sYearTag & " where isspers=1 order by acctdesc")
 
         ' The signed-in user's rights on this form; a user with no row gets none.
         Dim rights As DataTable = QueryTable("select alowadd, alowedt, alowdel, alowprnt from aduserrights where userid=@p0 and formname=@p1", sUserId, Me.Name)

@@ -454,7 +454,7 @@ Partial Public Class OESLSUpdt
 
                 If Len(Trim(mErrMessage)) <= 0 Then
                     'ictrancons
-                    mQuery = "Update ictrancons set "
+                    mQuery = "Update ictrancons" + sYearTag + " set "
 
                     mQuery += "iscancel=1 "
 
@@ -474,9 +474,9 @@ Partial Public Class OESLSUpdt
                     mQuery = "insert into icitemstock(brancode,vochtype,vochno,locacode,itemcode,stockqty,iscancel) "
 
                     ' Stock quantity is the line quantity times its debit/credit sign. For
-                    ' example, qty 5 with drcrsign -1 gives stockqty -5. The new rows are written
-                    ' with iscancel 0.
-                    mQuery += "select brancode,vochtype,vochno,locacode,itemcode,qty*drcrsign,0 from ictran Where vochtype='" + MySqlHelper.EscapeString(vochtype.Text) + "' and vochno='" + MySqlHelper.EscapeString(vochno.Text) + "' and brancode=" & Val(brancode.Text) & " "
+                    ' example, qty 5 with drcrsign -1 gives stockqty -5. The new rows take the
+                    ' lines' iscancel, just set to 1.
+                    mQuery += "select brancode,vochtype,vochno,locacode,itemcode,qty*drcrsign,iscancel from ictran" + sYearTag + " Where vochtype='" + MySqlHelper.EscapeString(vochtype.Text) + "' and vochno='" + MySqlHelper.EscapeString(vochno.Text) + "' and brancode=" & Val(brancode.Text) & " "
                     mErrMessage = exec_sql(dsnCompType, dsnCompStr, mQuery)
                 End If
 

@@ -81,6 +81,33 @@ Public Class SaveTests
     End Sub
 
     <Fact>
+    Public Sub WithAYearTagSaveEditSaveAndCancelKeepToTheTaggedTables()
+        For Each table As String In {"glmast", "gltran", "ictran", "ictrancons", "glaccts", "icitems", "icloca"}
+            ExecParams("drop table if exists " & table & "y26; create table " & table & "y26 like " & table & "; insert into " & table & "y26 select * from " & table)
+        Next
+        sYearTag = "y26"
+        Try
+            OpenForm()
+            EnterNewInvoice("C001", "5")
+            Assert.Empty(Saved())
+            Dim voucher As String = " where vochtype='SLS' and brancode=1 and vochno='" & Form.vochno.Text & "'"
+            Assert.Equal(0L, Scalar("select count(*) from glmast" & voucher))
+            Assert.Equal(7250D, CDbl(Scalar("select salesamnt from glmasty26" & voucher)))
+            Form.cmdEdt.PerformClick()
+            Assert.Empty(Saved())
+            Assert.Equal(-5D, CDbl(Scalar("select sum(batchqty) from ictranconsy26" & voucher)))
+            Assert.Equal(0L, Scalar("select count(*) from ictrancons" & voucher))
+            Using answers As New ModalAnswers(Reply(DialogResult.Yes), Reply(DialogResult.OK))
+                Form.cmdDel.PerformClick()
+            End Using
+            Assert.Equal(1, Scalar("select min(iscancel) from ictranconsy26" & voucher))
+            Assert.Equal(-5D, CDbl(Scalar("select sum(stockqty) from icitemstock" & voucher)))
+        Finally
+            sYearTag = ""
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub UndoDropsTheEditing()
         OpenForm()
         BrowseTo("26110001")
@@ -107,6 +134,7 @@ Public Class SaveTests
         Assert.Equal(1, Scalar("select min(iscancel) from ictrancons" & voucher))
         Assert.Equal(0L, Scalar("select count(*) from gltran" & voucher))
         Assert.Equal(-44D, CDbl(Scalar("select sum(stockqty) from icitemstock" & voucher)))
+        Assert.Equal(1, Scalar("select min(iscancel) from icitemstock" & voucher))
         Assert.Equal("", Form.vochno.Text)
         Assert.Equal(0, Form.DataGridView1.Rows.Count)
     End Sub
