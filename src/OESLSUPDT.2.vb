@@ -348,6 +348,7 @@ Partial Public Class OESLSUpdt
                         mErrMessage = exec_sql(dsnCompType, dsnCompStr, mQuery)
                         If Len(Trim(mErrMessage)) > 0 Then
                             MsgBox(mErrMessage)
+                            Exit Sub
                         End If
                         Continue For
                     Else
