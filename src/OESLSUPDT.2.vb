@@ -91,7 +91,7 @@ Partial Public Class OESLSUpdt
             mQuery = mQuery & "" _
                   & "Values(" & Val(brancode.Text) & ",'" & SqlText(vochtype.Text) & "',"
             mQuery = mQuery & "'" & SqlText(Trim(vochno.Text)) & "'," _
-                            & "0,'','','" + sUserId + "','" & Format(Now, "yyyyMMdd hh:mm") & "'"
+                            & "0,'','','" + sUserId + "','" & Format(Now, "yyyyMMdd HH:mm") & "'"
             mQuery = mQuery & ")"
             mErrMessage = exec_sql(dsnCompType, dsnCompStr, mQuery)
             If Len(Trim(mErrMessage)) > 0 Then
@@ -121,7 +121,7 @@ Partial Public Class OESLSUpdt
             mQuery = mQuery & "salesamnt=" & Val(nnetamnt.Text) & ","
             mQuery = mQuery & "iscancel=0,cancuser='',cancdate=null,"
             mQuery = mQuery & "updtuser='" + sUserId + "',"
-            mQuery = mQuery & "updtdate='" & Format(Now, "yyyy/MM/dd hh:mm") & "' "
+            mQuery = mQuery & "updtdate='" & Format(Now, "yyyy/MM/dd HH:mm") & "' "
             mQuery = mQuery & "where vochtype='" & SqlText(vochtype.Text) & "' "
             mQuery = mQuery & "and vochno='" & SqlText(vochno.Text) & "' "
             mQuery = mQuery & "and brancode=" & Val(brancode.Text) & " "

@@ -215,7 +215,9 @@ Partial Public Class OESLSUpdt
         With frmPrnt
             .CrystalReportViewer1.ReportSource = rptdoc
             .ShowDialog()
+            .Dispose()
         End With
+        rptdoc.Dispose()
 
     End Sub
 

@@ -452,7 +452,9 @@ Partial Public Class OESLSUpdt
                 .CrystalReportViewer1.ReportSource = RP
                 ' ShowDialog blocks this handler until the viewer is closed.
                 .ShowDialog()
+                .Dispose()
             End With
+            RP.Dispose()
         End If
     End Sub
 

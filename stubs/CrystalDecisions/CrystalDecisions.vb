@@ -3,6 +3,8 @@
 ' viewer shows both in grids instead of a laid-out report.
 Namespace CrystalDecisions.CrystalReports.Engine
     Public Class ReportDocument
+        Inherits System.ComponentModel.Component
+
         Private mRows As DataTable
         Private ReadOnly mParameters As New SortedDictionary(Of Integer, Object)
 
