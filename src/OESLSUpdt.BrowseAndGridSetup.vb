@@ -24,45 +24,45 @@ Partial Public Class OESLSUpdt
         InitReco()
     End Sub
     Private Sub cmdFind_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdFind.Click
-        Dim mstr_rep$
+        Dim mvochno$
         ' The first tab is brought forward so the loaded voucher's details are visible.
         TabControl1.SelectedTab = TabPage1
         ' A blank result from the lookup leaves the current voucher loaded.
-        mstr_rep = HelpShow("vochno", Me.Name, vochtype.Text, "vochno", "")
+        mvochno = HelpShow("vochno", Me.Name, vochtype.Text, "vochno", "")
         ' A blank result means no voucher was picked.
-        If Len(Trim(mstr_rep)) <> 0 Then
-            vochno.Text = mstr_rep
+        If Len(Trim(mvochno)) <> 0 Then
+            vochno.Text = mvochno
             AddMode = Nothing
             InitReco()
         End If
     End Sub
     Private Sub cmdPrev_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdPrev.Click
         Dim rs As Data.DataTable
-        Dim mchqno$
+        Dim mvochno$
         TabControl1.SelectedTab = TabPage1
-        mchqno = ""
+        mvochno = ""
         ' vochno is compared as text, so the previous voucher is the one that sorts just before
         ' the current one by string order. For example, "10" sorts before "9".
         mQuery = "select max(vochno) as vochno From glmast" & sYearTag & " Where vochtype='" & Replace(vochtype.Text, "'", "''") & "' and "
         mQuery = mQuery & "vochno<'" & Replace(vochno.Text, "'", "''") & "' and brancode=" & Val(brancode.Text) & " "
         rs = getdata(dsnCompType, dsnCompStr, mQuery)
-        ' With no rows, the jump skips the read and mchqno stays "", so nothing is loaded.
+        ' With no rows, the jump skips the read and mvochno stays "", so nothing is loaded.
         If (rs.Rows.Count <= 0) Then GoTo rtn
         ' max() always returns one row. When no smaller number exists, that row holds NULL and is
         ' turned into "", so the screen stays on the current voucher.
-        mchqno = IIf(IsDBNull(rs.Rows(0)("vochno")), "", rs.Rows(0)("vochno"))
+        mvochno = IIf(IsDBNull(rs.Rows(0)("vochno")), "", rs.Rows(0)("vochno"))
 
-rtn:    If Len(Trim(mchqno)) <> 0 Then
-            vochno.Text = mchqno
+rtn:    If Len(Trim(mvochno)) <> 0 Then
+            vochno.Text = mvochno
             AddMode = Nothing
             InitReco()
         End If
     End Sub
     Private Sub cmdNext_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdNext.Click
         Dim rs As Data.DataTable
-        Dim mchqno$
+        Dim mvochno$
         TabControl1.SelectedTab = TabPage1
-        mchqno = ""
+        mvochno = ""
         ' This mirrors cmdPrev with min() and ">". Text ordering applies here too, so "9" is
         ' followed by nothing that starts with "1".
         mQuery = "select min(vochno) as vochno From glmast" & sYearTag & " Where vochtype='" & Replace(vochtype.Text, "'", "''") & "' and "
@@ -71,10 +71,10 @@ rtn:    If Len(Trim(mchqno)) <> 0 Then
         If (rs.Rows.Count <= 0) Then GoTo rtn
         ' When there is no later voucher, min() yields NULL, which becomes "" and leaves the
         ' current record unchanged.
-        mchqno = IIf(IsDBNull(rs.Rows(0)("vochno")), "", rs.Rows(0)("vochno"))
+        mvochno = IIf(IsDBNull(rs.Rows(0)("vochno")), "", rs.Rows(0)("vochno"))
 rtn:
-        If Len(Trim(mchqno)) <> 0 Then
-            vochno.Text = mchqno
+        If Len(Trim(mvochno)) <> 0 Then
+            vochno.Text = mvochno
             AddMode = Nothing
             InitReco()
         End If
@@ -127,7 +127,7 @@ rtn:
             End If
         End If
     End Sub
-    Private Sub OEUpdtSLS_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
+    Private Sub OESLSUpdt_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
         ' Layout errors during resize are ignored. On Error GoTo 0 below restores normal error
         ' handling for the rest of the handler.
         On Error Resume Next
@@ -172,27 +172,27 @@ rtn:
     End Sub
     Private Sub SetupGridView1()
         With Me
-            Dim CTextBoxColumn As New DataGridViewTextBoxColumn
-            Dim BCodeTextBoxColumn As New DataGridViewTextBoxColumn
+            Dim TrannoTextBoxColumn As New DataGridViewTextBoxColumn
+            Dim LocaCodeTextBoxColumn As New DataGridViewTextBoxColumn
             Dim DiscRTextBoxColumn As New DataGridViewNumericTextBoxColumn
             Dim DiscATextBoxColumn As New DataGridViewNumericTextBoxColumn
             Dim NetAmntTextBoxColumn As New DataGridViewNumericTextBoxColumn
             Dim InvDiscPTextBoxColumn As New DataGridViewNumericTextBoxColumn
             Dim InvDiscATextBoxColumn As New DataGridViewNumericTextBoxColumn
-            Dim BrcodeTextBoxColumn As New DataGridViewButtonColumn
-            Dim BDescTextBoxColumn As New DataGridViewTextBoxColumn
-            Dim GbtnCodeColumn As New DataGridViewButtonColumn
-            Dim GrcodeColumn As New DataGridViewTextBoxColumn
-            Dim GrdescColumn As New DataGridViewTextBoxColumn
-            Dim GPoQutyColumn As New DataGridViewNumericTextBoxColumn
-            Dim GbtnStkQty As New DataGridViewNumericTextBoxColumn
-            Dim GbtnPcsQty As New DataGridViewNumericTextBoxColumn
+            Dim LocaCodeButtonColumn As New DataGridViewButtonColumn
+            Dim LocaDescTextBoxColumn As New DataGridViewTextBoxColumn
+            Dim ItemCodeButtonColumn As New DataGridViewButtonColumn
+            Dim ItemCodeTextBoxColumn As New DataGridViewTextBoxColumn
+            Dim ItemDescTextBoxColumn As New DataGridViewTextBoxColumn
+            Dim QtyTextBoxColumn As New DataGridViewNumericTextBoxColumn
+            Dim QtycTextBoxColumn As New DataGridViewNumericTextBoxColumn
+            Dim QtypTextBoxColumn As New DataGridViewNumericTextBoxColumn
             Dim GUnitColumn As New DataGridViewTextBoxColumn
             Dim GRateTextBoxColumn As New DataGridViewNumericTextBoxColumn
             Dim GAmntTextBoxColumn As New DataGridViewNumericTextBoxColumn
             Dim GBatchIdColumn As New DataGridViewTextBoxColumn
 
-            With CTextBoxColumn
+            With TrannoTextBoxColumn
                 .HeaderText = "#."
                 .Name = "tranno"
                 .DataPropertyName = "tranno"
@@ -205,7 +205,7 @@ rtn:
                 .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
             End With
 
-            With BCodeTextBoxColumn
+            With LocaCodeTextBoxColumn
                 .HeaderText = "Store Id"
                 ' Cells are read and written by this Name elsewhere, for example
                 ' Cells.Item("locacode"). Renaming the column breaks those lookups.
@@ -221,7 +221,7 @@ rtn:
                 .Visible = True
             End With
 
-            With BrcodeTextBoxColumn
+            With LocaCodeButtonColumn
                 .HeaderText = ">"
                 .Name = "h_locacode"
                 ' The DataPropertyName here differs from the column Name. Binding uses
@@ -238,7 +238,7 @@ rtn:
                 .Visible = True
             End With
 
-            With BDescTextBoxColumn
+            With LocaDescTextBoxColumn
                 .HeaderText = "StoreName"
                 .ValueType = GetType(String)
                 .Name = "locadesc"
@@ -251,7 +251,7 @@ rtn:
                 .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
             End With
 
-            With GbtnCodeColumn
+            With ItemCodeButtonColumn
                 .HeaderText = ">"
                 .Name = "h_itemcode"
                 .DataPropertyName = "h_itemcode"
@@ -265,7 +265,7 @@ rtn:
                 .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
             End With
 
-            With GrcodeColumn
+            With ItemCodeTextBoxColumn
                 .HeaderText = "ItemCode"
                 .Name = "itemcode"
                 .DataPropertyName = "itemcode"
@@ -278,7 +278,7 @@ rtn:
                 .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
             End With
 
-            With GrdescColumn
+            With ItemDescTextBoxColumn
                 .HeaderText = "Description"
                 .ValueType = GetType(String)
                 .Name = "itemdesc"
@@ -304,7 +304,7 @@ rtn:
                 .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
             End With
 
-            With GPoQutyColumn
+            With QtyTextBoxColumn
                 .HeaderText = "Qty"
                 .Name = "qty"
                 .DataPropertyName = "qty"
@@ -322,7 +322,7 @@ rtn:
                 .DefaultCellStyle.Format = "#,##0.0000"
             End With
 
-            With GbtnStkQty
+            With QtycTextBoxColumn
                 .HeaderText = "Box"
                 .Name = "qtyc"
                 .DataPropertyName = "qtyc"
@@ -340,7 +340,7 @@ rtn:
                 .Visible = True
             End With
 
-            With GbtnPcsQty
+            With QtypTextBoxColumn
                 .HeaderText = "Pcs"
                 .Name = "qtyp"
                 .DataPropertyName = "qtyp"
@@ -491,18 +491,18 @@ rtn:
                 .Columns.Clear()
                 ' The add order is the display order. Each ">" lookup button sits directly after
                 ' the code column it fills.
-                .Columns.Add(CTextBoxColumn)
-                .Columns.Add(BCodeTextBoxColumn)
-                .Columns.Add(BrcodeTextBoxColumn)
-                .Columns.Add(BDescTextBoxColumn)
-                .Columns.Add(GrcodeColumn)
-                .Columns.Add(GbtnCodeColumn)
-                .Columns.Add(GrdescColumn)
+                .Columns.Add(TrannoTextBoxColumn)
+                .Columns.Add(LocaCodeTextBoxColumn)
+                .Columns.Add(LocaCodeButtonColumn)
+                .Columns.Add(LocaDescTextBoxColumn)
+                .Columns.Add(ItemCodeTextBoxColumn)
+                .Columns.Add(ItemCodeButtonColumn)
+                .Columns.Add(ItemDescTextBoxColumn)
                 .Columns.Add(GUnitColumn)
 
-                .Columns.Add(GPoQutyColumn)
-                .Columns.Add(GbtnStkQty)
-                .Columns.Add(GbtnPcsQty)
+                .Columns.Add(QtyTextBoxColumn)
+                .Columns.Add(QtycTextBoxColumn)
+                .Columns.Add(QtypTextBoxColumn)
                 .Columns.Add(GRateTextBoxColumn)
                 .Columns.Add(GAmntTextBoxColumn)
                 .Columns.Add(DiscRTextBoxColumn)
