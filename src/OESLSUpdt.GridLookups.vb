@@ -67,7 +67,7 @@ Partial Public Class OESLSUpdt
     ''' colour. An item pick also reprices the row.
     ''' </summary>
     Private Sub DataGridView1_CellClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView1.CellClick
-        Dim ds, ds1, ds3 As DataTable
+        Dim dtloca, dtitems, dtRate As DataTable
         If AddMode < 1 Then Exit Sub
 
         With DataGridView1
@@ -81,12 +81,12 @@ Partial Public Class OESLSUpdt
                 mQuery = mQuery & "where (iscancel is null or iscancel<=0) and brancode=" & Val(brancode.Text) & " "
                 ' Val turns non-numeric text into 0, which then fails the lookup.
                 mQuery = mQuery & "and locacode=" & Val(DataGridView1.CurrentRow.Cells("locacode").Value) & " "
-                ds = getdata(dsnCompType, dsnCompStr, mQuery)
+                dtloca = getdata(dsnCompType, dsnCompStr, mQuery)
                 ' The message is reset to a single space, not to an empty string.
                 mErrMessage = " "
                 ' An unmatched nonblank code stays in the cell; the cell is only selected and a
                 ' beep sounds. A blank code raises nothing.
-                If ds.Rows.Count <= 0 Then
+                If dtloca.Rows.Count <= 0 Then
                     If Len(Trim(DataGridView1.CurrentRow.Cells("locacode").Value)) > 0 Then
                         mErrMessage = "Invalid Code, please enter a valid one!"
                         .CurrentCell.Selected = True
@@ -95,7 +95,7 @@ Partial Public Class OESLSUpdt
                         Beep()
                     End If
                 Else
-                    If IsDBNull(ds.Rows(0).Item("locacode")) Then
+                    If IsDBNull(dtloca.Rows(0).Item("locacode")) Then
                         ' The last grid row is exempt from the error, so the new-entry row does
                         ' not beep.
                         If Len(Trim(DataGridView1.CurrentRow.Cells("locacode").Value)) > 0 And Not (e.RowIndex = DataGridView1.Rows.Count - 1) Then
@@ -105,7 +105,7 @@ Partial Public Class OESLSUpdt
                             Beep()
                         End If
                     Else
-                        DataGridView1.CurrentRow.Cells("locadesc").Value = IIf(IsDBNull(ds.Rows(0).Item("locadesc")), "", ds.Rows(0).Item("locadesc"))
+                        DataGridView1.CurrentRow.Cells("locadesc").Value = IIf(IsDBNull(dtloca.Rows(0).Item("locadesc")), "", dtloca.Rows(0).Item("locadesc"))
                     End If
                 End If
 
@@ -137,9 +137,9 @@ Partial Public Class OESLSUpdt
                 mQuery = "Select * from icitems" & sYearTag & " "
                 mQuery = mQuery & "where (iscancel is null or iscancel<=0) "
                 mQuery = mQuery & "and itemcode=" & Val(DataGridView1.CurrentRow.Cells("itemcode").Value) & " "
-                ds1 = getdata(dsnCompType, dsnCompStr, mQuery)
+                dtitems = getdata(dsnCompType, dsnCompStr, mQuery)
                 mErrMessage = " "
-                If ds1.Rows.Count <= 0 Then
+                If dtitems.Rows.Count <= 0 Then
                     If Len(Trim(DataGridView1.CurrentRow.Cells("itemcode").Value)) > 0 Then
                         mErrMessage = "Invalid Code, please enter a valid one!"
                         .CurrentCell.Selected = True
@@ -147,7 +147,7 @@ Partial Public Class OESLSUpdt
                         Beep()
                     End If
                 Else
-                    If IsDBNull(ds1.Rows(0).Item("itemcode")) Then
+                    If IsDBNull(dtitems.Rows(0).Item("itemcode")) Then
                         If Len(Trim(DataGridView1.CurrentRow.Cells("itemcode").Value)) > 0 And Not (e.RowIndex = DataGridView1.Rows.Count - 1) Then
                             mErrMessage = "Invalid Code, please enter a valid one!"
                             .CurrentCell.Selected = True
@@ -155,27 +155,27 @@ Partial Public Class OESLSUpdt
                             Beep()
                         End If
                     Else
-                        DataGridView1.CurrentRow.Cells("itemdesc").Value = IIf(IsDBNull(ds1.Rows(0).Item("itemdesc")), "", ds1.Rows(0).Item("itemdesc"))
-                        DataGridView1.CurrentRow.Cells("pkngunit").Value = IIf(IsDBNull(ds1.Rows(0).Item("pkngunit")), "", ds1.Rows(0).Item("pkngunit"))
+                        DataGridView1.CurrentRow.Cells("itemdesc").Value = IIf(IsDBNull(dtitems.Rows(0).Item("itemdesc")), "", dtitems.Rows(0).Item("itemdesc"))
+                        DataGridView1.CurrentRow.Cells("pkngunit").Value = IIf(IsDBNull(dtitems.Rows(0).Item("pkngunit")), "", dtitems.Rows(0).Item("pkngunit"))
                         ' Each field is set only when the database value is not null, so a null
                         ' keeps whatever the textbox held before.
-                        If IsDBNull(ds1.Rows(0).Item("packsize")) Then Else packsize.Text = Val(ds1.Rows(0).Item("packsize"))
-                        If IsDBNull(ds1.Rows(0).Item("wtpunit")) Then Else wtpunit.Text = Val(ds1.Rows(0).Item("wtpunit"))
+                        If IsDBNull(dtitems.Rows(0).Item("packsize")) Then Else packsize.Text = Val(dtitems.Rows(0).Item("packsize"))
+                        If IsDBNull(dtitems.Rows(0).Item("wtpunit")) Then Else wtpunit.Text = Val(dtitems.Rows(0).Item("wtpunit"))
 
                         ' Errors from the unit text are ignored so the price fill still runs.
                         On Error Resume Next
-                        If IsDBNull(ds1.Rows(0).Item("pkngunit")) Then Else pkngunit.Text = Trim(ds1.Rows(0).Item("pkngunit"))
+                        If IsDBNull(dtitems.Rows(0).Item("pkngunit")) Then Else pkngunit.Text = Trim(dtitems.Rows(0).Item("pkngunit"))
                         On Error GoTo 0
 
-                        If IsDBNull(ds1.Rows(0).Item("unitwt")) Then Else unitwt.Text = Val(ds1.Rows(0).Item("unitwt"))
-                        If IsDBNull(ds1.Rows(0).Item("unitwidth")) Then Else unitwidth.Text = Val(ds1.Rows(0).Item("unitwidth"))
-                        If IsDBNull(ds1.Rows(0).Item("unitlength")) Then Else unitlength.Text = Val(ds1.Rows(0).Item("unitlength"))
+                        If IsDBNull(dtitems.Rows(0).Item("unitwt")) Then Else unitwt.Text = Val(dtitems.Rows(0).Item("unitwt"))
+                        If IsDBNull(dtitems.Rows(0).Item("unitwidth")) Then Else unitwidth.Text = Val(dtitems.Rows(0).Item("unitwidth"))
+                        If IsDBNull(dtitems.Rows(0).Item("unitlength")) Then Else unitlength.Text = Val(dtitems.Rows(0).Item("unitlength"))
 
                         Dim mrate_defa As String = ""
                         Dim mprice_defa As Double = 0
                         ' The item's saleprice is the fallback rate when no price-category row
                         ' applies.
-                        If IsDBNull(ds1.Rows(0).Item("saleprice")) Then Else mprice_defa = Val(ds1.Rows(0).Item("saleprice"))
+                        If IsDBNull(dtitems.Rows(0).Item("saleprice")) Then Else mprice_defa = Val(dtitems.Rows(0).Item("saleprice"))
 
                         ' This picks the price row for the item in the price category of the
                         ' account in corrcode, effective on or before the voucher date, with the
@@ -187,12 +187,12 @@ Partial Public Class OESLSUpdt
                         mQuery = mQuery & "where x.acctcode='" & Replace(Trim(corrcode.Text), "'", "''") & "') "
                         mQuery = mQuery & "and a.effedate<='" & Format(vochdate.Value, sDtQuery) & "' "
                         mQuery = mQuery & "order by a.batchrate desc "
-                        ds3 = getdata(dsnCompType, dsnCompStr, mQuery)
+                        dtRate = getdata(dsnCompType, dsnCompStr, mQuery)
                         ' With no matching price row, the item's own saleprice stays as the rate.
-                        If ds3.Rows.Count <= 0 Then
+                        If dtRate.Rows.Count <= 0 Then
                         Else
-                            If IsDBNull(ds3.Rows(0).Item("saleprice")) Then Else mprice_defa = Val(ds3.Rows(0).Item("saleprice"))
-                            If IsDBNull(ds3.Rows(0).Item("batchrate")) Then Else mrate_defa = Val(ds3.Rows(0).Item("batchrate"))
+                            If IsDBNull(dtRate.Rows(0).Item("saleprice")) Then Else mprice_defa = Val(dtRate.Rows(0).Item("saleprice"))
+                            If IsDBNull(dtRate.Rows(0).Item("batchrate")) Then Else mrate_defa = Val(dtRate.Rows(0).Item("batchrate"))
                         End If
 
                         ' The rate is written first because amount reads it back from the cell.
