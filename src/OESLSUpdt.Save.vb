@@ -58,18 +58,18 @@ Partial Public Class OESLSUpdt
         mCommCode = ""
         mCommCode = Trim(getitem(dsnCompType, dsnCompStr, "select commcode from adsetup where brancode=" & Val(brancode.Text) & ""))
 
-        Dim MdvDte As String
-        Dim MdvPrd As String
+        Dim DocDate As String
+        Dim PostDate As String
         txtMessage.Text = ""
         misErrors = 0
         mErrMessage = ""
         spercode.Text = sperdesc.SelectedValue
-        MdvDte = Format(vochdate.Value, "yyyyMMdd")
-        MdvPrd = ""
-        MdvPrd = getitem(dsnCompType, dsnCompStr, "select max(postdate) as postdate from adposting ")
-        If IsDBNull(MdvPrd) Then
-        ElseIf Len(Trim(MdvPrd)) > 0 Then
-            If MdvDte <= Trim(MdvPrd) Then
+        DocDate = Format(vochdate.Value, "yyyyMMdd")
+        PostDate = ""
+        PostDate = getitem(dsnCompType, dsnCompStr, "select max(postdate) as postdate from adposting ")
+        If IsDBNull(PostDate) Then
+        ElseIf Len(Trim(PostDate)) > 0 Then
+            If DocDate <= Trim(PostDate) Then
                 varRes = MsgBox("Cannot enter transactions in Posted Period", MsgBoxStyle.OkOnly, "WARNING")
                 misErrors = misErrors + 1
             End If
@@ -103,7 +103,7 @@ Partial Public Class OESLSUpdt
         End If
         If Len(Trim(mErrMessage)) <= 0 Then
             mQuery = "Update glmast" + sYearTag + " Set "
-            mQuery = mQuery & "vochdate='" & Format(vochdate.Value, "yyyy/MM/dd").ToString() & "',"
+            mQuery = mQuery & "vochdate='" & Format(vochdate.Value, "yyyy/MM/dd") & "',"
             mQuery = mQuery & "squoteno='" & Trim(Replace(squoteno.Text, "'", "")) & "',"
             mQuery = mQuery & "corrcode='" & Replace(corrcode.Text, "'", "''") & "',"
             mQuery = mQuery & "corrdesc='" & Trim(Replace(prtyname.Text, "'", "")) & "',"
@@ -163,7 +163,7 @@ Partial Public Class OESLSUpdt
                 Tmp_Query = Tmp_Query & "" _
                         & "Values(" & Val(brancode.Text) & ",'" & SqlText(vochtype.Text) & "','" & SqlText(vochno.Text) & "',"
                 Tmp_Query = Tmp_Query & "" & mtranno & ","
-                Tmp_Query = Tmp_Query & "'" & Format(vochdate.Value, "yyyy/MM/dd").ToString() & "',"
+                Tmp_Query = Tmp_Query & "'" & Format(vochdate.Value, "yyyy/MM/dd") & "',"
                 If IsDBNull(DataGridView1.Rows(Sr_No).Cells("locacode").Value) Then
                     Tmp_Query = Tmp_Query & "1,"
                 Else
@@ -286,23 +286,23 @@ Partial Public Class OESLSUpdt
                 Exit Sub
             End If
         End If
-        Dim dtTab As DataTable
-        Dim er1 As Integer
+        Dim dtCons As DataTable
+        Dim Row_No As Integer
         Dim Tmp_Rate As Double
         Dim TotDiv As Double
-        Dim asgnamnt As Double
+        Dim asgnqty As Double
         Dim CumQty As Double
         Dim avlstk As Double
-        Dim dtTable As DataTable
+        Dim dtBatches As DataTable
         Dim Lpstk As Integer
         Dim Irate As Double
         Dim curramount As Double
         If Len(Trim(mErrMessage)) <= 0 Then
             Btch_No = ""
             mtranno = 0
-            For er1 = 0 To DataGridView1.Rows.Count() - 1
-                If IsDBNull(DataGridView1.Rows(er1).Cells("itemcode").Value) Then Continue For
-                mtranno = Val(DataGridView1.Rows(er1).Cells(0).Value)
+            For Row_No = 0 To DataGridView1.Rows.Count() - 1
+                If IsDBNull(DataGridView1.Rows(Row_No).Cells("itemcode").Value) Then Continue For
+                mtranno = Val(DataGridView1.Rows(Row_No).Cells(0).Value)
                 Itmcde = 0
                 Loccde = 0
                 GtQty = 0
@@ -310,36 +310,36 @@ Partial Public Class OESLSUpdt
                 Tmp_Rate = 0
                 Irate = 0
                 curramount = 0
-                asgnamnt = 0
+                asgnqty = 0
                 Btch_No = ""
-                If IsDBNull(DataGridView1.Rows(er1).Cells("locacode").Value) Then
+                If IsDBNull(DataGridView1.Rows(Row_No).Cells("locacode").Value) Then
                 Else
-                    Loccde = Val(DataGridView1.Rows(er1).Cells("locacode").Value)
+                    Loccde = Val(DataGridView1.Rows(Row_No).Cells("locacode").Value)
                 End If
-                If IsDBNull(DataGridView1.Rows(er1).Cells("itemcode").Value) Then
+                If IsDBNull(DataGridView1.Rows(Row_No).Cells("itemcode").Value) Then
                 Else
-                    Itmcde = Val(DataGridView1.Rows(er1).Cells("itemcode").Value)
+                    Itmcde = Val(DataGridView1.Rows(Row_No).Cells("itemcode").Value)
                 End If
-                If IsDBNull(DataGridView1.Rows(er1).Cells("qty").Value) Then
+                If IsDBNull(DataGridView1.Rows(Row_No).Cells("qty").Value) Then
                 Else
-                    GtQty = Val(DataGridView1.Rows(er1).Cells("qty").Value)
+                    GtQty = Val(DataGridView1.Rows(Row_No).Cells("qty").Value)
                 End If
-                Tmp_Rate = Math.Round(calcDiv(Val(DataGridView1.Rows(er1).Cells("netamnt").Value), Val(DataGridView1.Rows(er1).Cells("qty").Value)), 4)
+                Tmp_Rate = Math.Round(calcDiv(Val(DataGridView1.Rows(Row_No).Cells("netamnt").Value), Val(DataGridView1.Rows(Row_No).Cells("qty").Value)), 4)
                 If Loccde <> 0 And Itmcde <> 0 And GtQty <> 0 Then
-                    asgnamnt = 0
+                    asgnqty = 0
                     mQuery = "select sum(batchqty) as batchqty from ictrancons" & sYearTag & _
                             " Where iscancel=1 "
                     mQuery = mQuery & "and brancode=" & Val(brancode.Text) & " and vochtype='" & SqlText(vochtype.Text) & "' and vochno='" & SqlText(vochno.Text) & "' "
                     mQuery = mQuery & "and locacode=" & Loccde & " and itemcode=" & Itmcde & " "
                     mQuery = mQuery & "and tranno=" & mtranno & " "
-                    dtTab = getdata(dsnCompType, dsnCompStr, mQuery)
-                    If dtTab.Rows.Count > 0 Then
-                        If IsDBNull(dtTab.Rows(0).Item("batchqty")) Then
+                    dtCons = getdata(dsnCompType, dsnCompStr, mQuery)
+                    If dtCons.Rows.Count > 0 Then
+                        If IsDBNull(dtCons.Rows(0).Item("batchqty")) Then
                         Else
-                            asgnamnt = Val(dtTab.Rows(0).Item("batchqty"))
+                            asgnqty = Val(dtCons.Rows(0).Item("batchqty"))
                         End If
                     End If
-                    If asgnamnt = GtQty Then
+                    If asgnqty = GtQty Then
                         mQuery = "update ictrancons" & sYearTag & " set vochdate='" & Format(vochdate.Value, DLLModule.sDtQuery) & "'" & ","
                         mQuery = mQuery & "iscancel=0 where brancode=" & Val(brancode.Text) & " "
                         mQuery = mQuery & "and vochtype='" & SqlText(vochtype.Text) & "' and vochno='" & SqlText(vochno.Text) & "' "
@@ -359,17 +359,17 @@ Partial Public Class OESLSUpdt
                         mQuery = mQuery & "group by a.BatchId "
                         mQuery = mQuery & "having sum(a.batchqty)>0 "
                         mQuery = mQuery & "order by a.BatchId "
-                        dtTable = getdata(dsnCompType, dsnCompStr, mQuery)
-                        If dtTable.Rows.Count <= 0 Then
+                        dtBatches = getdata(dsnCompType, dsnCompStr, mQuery)
+                        If dtBatches.Rows.Count <= 0 Then
                         Else
 
-                            If IsDBNull(dtTable.Rows(0).Item("batchid")) Then
+                            If IsDBNull(dtBatches.Rows(0).Item("batchid")) Then
                             Else
                                 avlstk = 0
                                 CumQty = GtQty
-                                For Lpstk = 0 To dtTable.Rows.Count - 1
-                                    If IsDBNull(dtTable.Rows(Lpstk).Item("Stock")) Then Continue For
-                                    avlstk = Val(dtTable.Rows(Lpstk).Item("Stock"))
+                                For Lpstk = 0 To dtBatches.Rows.Count - 1
+                                    If IsDBNull(dtBatches.Rows(Lpstk).Item("Stock")) Then Continue For
+                                    avlstk = Val(dtBatches.Rows(Lpstk).Item("Stock"))
                                     If avlstk > CumQty Then
                                         avlstk = CumQty
                                     End If
@@ -382,7 +382,7 @@ Partial Public Class OESLSUpdt
                                     mQuery = mQuery & "'" & SqlText(vochtype.Text) & "','" & SqlText(Trim(vochno.Text)) & "',"
                                     mQuery = mQuery & "" & Loccde & ","
                                     mQuery = mQuery & "" & Itmcde & "," & mtranno & ","
-                                    mQuery = mQuery & "'" & SqlText(Convert.ToString(dtTable.Rows(Lpstk).Item("batchid"))) & "',"
+                                    mQuery = mQuery & "'" & SqlText(Convert.ToString(dtBatches.Rows(Lpstk).Item("batchid"))) & "',"
                                     mQuery = mQuery & "1," & avlstk * -1 & ","
                                     mQuery = mQuery & "0,0,"
                                     mQuery = mQuery & "0)"
