@@ -38,10 +38,10 @@ Partial Public Class OESLSUpdt
         Dim NetAmt As Double
         Dim DAmnt As Double
 
-        tamount.Text = Val(0)
-        tdiscamnt.Text = Val(0)
-        tnetamnt.Text = Val(0)
-        nnetamnt.Text = Val(0)
+        tamount.Text = 0
+        tdiscamnt.Text = 0
+        tnetamnt.Text = 0
+        nnetamnt.Text = 0
 
         ' Ends equal to the number of grid rows.
         mtranno = 0
@@ -119,7 +119,7 @@ Partial Public Class OESLSUpdt
     End Sub
 
     Private Sub RefrPrnt(ByVal destout As Integer)
-        Dim sProc As String = ""
+        Dim sSqlString As String = ""
 
         Dim frmPrnt As ShowReport
 
@@ -128,50 +128,50 @@ Partial Public Class OESLSUpdt
 
         ' Company details are embedded as literals with single quotes doubled, so the report gets
         ' them as columns on every row.
-        sProc = "select '" & Replace(sCompName, "'", "''") & "' as distname,"
-        sProc = sProc & "'" & Replace(sCompaddr, "'", "''") & "' as distaddr,'" & Replace(sComptelno, "'", "''") & "' as disttel,"
-        sProc = sProc & "'" & Replace(sCompUrl, "'", "''") & "' as url,'" & Replace(sCompemailid, "'", "''") & "' as emailid,"
-        sProc = sProc & "'" & Replace(sCompgstno, "'", "''") & "' as sregno,'" & Replace(sCompntnno, "'", "''") & "' as ntnno,"
-        sProc = sProc & "a.vochtype,a.vochno,a.vochdate,a.refno,a.refdate,a.remarks,"
-        sProc = sProc & "a.prtyname as PrtyName,"
-        sProc = sProc & "a.address as PrtyAddr,a.telno as PrtyTel,c.strno as PrtyGST,"
-        sProc = sProc & "a.corrcode as PrtyCode,c.acctdesc as PrtyDesc,"
+        sSqlString = "select '" & Replace(sCompName, "'", "''") & "' as distname,"
+        sSqlString = sSqlString & "'" & Replace(sCompaddr, "'", "''") & "' as distaddr,'" & Replace(sComptelno, "'", "''") & "' as disttel,"
+        sSqlString = sSqlString & "'" & Replace(sCompUrl, "'", "''") & "' as url,'" & Replace(sCompemailid, "'", "''") & "' as emailid,"
+        sSqlString = sSqlString & "'" & Replace(sCompgstno, "'", "''") & "' as sregno,'" & Replace(sCompntnno, "'", "''") & "' as ntnno,"
+        sSqlString = sSqlString & "a.vochtype,a.vochno,a.vochdate,a.refno,a.refdate,a.remarks,"
+        sSqlString = sSqlString & "a.prtyname as PrtyName,"
+        sSqlString = sSqlString & "a.address as PrtyAddr,a.telno as PrtyTel,c.strno as PrtyGST,"
+        sSqlString = sSqlString & "a.corrcode as PrtyCode,c.acctdesc as PrtyDesc,"
 
-        sProc = sProc & "a.footer1,a.footer2,a.footer3,a.footer4,a.footer5,"
+        sSqlString = sSqlString & "a.footer1,a.footer2,a.footer3,a.footer4,a.footer5,"
 
-        sProc = sProc & "a.spercode,e.acctdesc as spername,a.cartamnt,a.invdiscp,a.invdisca,"
+        sSqlString = sSqlString & "a.spercode,e.acctdesc as spername,a.cartamnt,a.invdiscp,a.invdisca,"
 
-        sProc = sProc & "b.tranno,b.locacode,b.itemcode,d.itemdesc,d.packsize,b.baseunit,b.pkngunit,"
-        sProc = sProc & "g.branddesc as itembrand,"
-        sProc = sProc & "b.qty,b.qtyc,b.qtyp,b.rate,b.amount,"
-        sProc = sProc & "b.discpct,b.discamnt,"
-        sProc = sProc & "b.staxpct,b.staxamnt,b.netamnt,b.commpct,b.commamnt,isnull(b.qtydsp,0) as qtydsp,"
+        sSqlString = sSqlString & "b.tranno,b.locacode,b.itemcode,d.itemdesc,d.packsize,b.baseunit,b.pkngunit,"
+        sSqlString = sSqlString & "g.branddesc as itembrand,"
+        sSqlString = sSqlString & "b.qty,b.qtyc,b.qtyp,b.rate,b.amount,"
+        sSqlString = sSqlString & "b.discpct,b.discamnt,"
+        sSqlString = sSqlString & "b.staxpct,b.staxamnt,b.netamnt,b.commpct,b.commamnt,isnull(b.qtydsp,0) as qtydsp,"
 
-        sProc = sProc & "a.collmode,a.cheqno,a.cheqdate,a.cheqbank,a.collamnt as collamnt,"
-        sProc = sProc & "isnull(a.collcash,0) as collcash,a.collcheq as collcheq,"
-        sProc = sProc & "a.adjcode,isnull(a.adjamnt,0) as adjamnt,1 as seqno,'Sales Invoice' as invtype,"
-        sProc = sProc & "a.squoteno,a.sorderno,a.smsno,a.emailid,a.projcode,a.projdesc,"
-        sProc = sProc & "a.commcode2,a.commdesc2,a.commamnt2,a.commremarks2,"
-        sProc = sProc & "a.plumbcode,a.plumbdesc,a.plumbchgs,"
-        sProc = sProc & "a.cardcode,a.carddesc,a.cardchgs,"
-        sProc = sProc & "a.cardcd,isnull(a.collcard,0) as collcard,a.cardno,a.cardbank "
+        sSqlString = sSqlString & "a.collmode,a.cheqno,a.cheqdate,a.cheqbank,a.collamnt as collamnt,"
+        sSqlString = sSqlString & "isnull(a.collcash,0) as collcash,a.collcheq as collcheq,"
+        sSqlString = sSqlString & "a.adjcode,isnull(a.adjamnt,0) as adjamnt,1 as seqno,'Sales Invoice' as invtype,"
+        sSqlString = sSqlString & "a.squoteno,a.sorderno,a.smsno,a.emailid,a.projcode,a.projdesc,"
+        sSqlString = sSqlString & "a.commcode2,a.commdesc2,a.commamnt2,a.commremarks2,"
+        sSqlString = sSqlString & "a.plumbcode,a.plumbdesc,a.plumbchgs,"
+        sSqlString = sSqlString & "a.cardcode,a.carddesc,a.cardchgs,"
+        sSqlString = sSqlString & "a.cardcd,isnull(a.collcard,0) as collcard,a.cardno,a.cardbank "
 
         ' sYearTag selects the year-specific set of tables. Left joins keep the header row even
         ' when a voucher has no line rows.
-        sProc = sProc & "from (((((glmast" & sYearTag & " a "
-        sProc = sProc & "left join ictran" & sYearTag & " b on b.brancode=a.brancode and b.vochtype=a.vochtype and b.vochno=a.vochno) "
-        sProc = sProc & "left join glaccts" & sYearTag & " c on c.brancode=a.brancode and c.acctcode=a.corrcode) "
-        sProc = sProc & "left join icitems" & sYearTag & " d on d.itemcode=b.itemcode) "
-        sProc = sProc & "left join glaccts" & sYearTag & " e on e.brancode=a.brancode and e.acctcode=a.spercode) "
-        sProc = sProc & "left join icitembrands g on g.brandcode=d.brandcode) "
+        sSqlString = sSqlString & "from (((((glmast" & sYearTag & " a "
+        sSqlString = sSqlString & "left join ictran" & sYearTag & " b on b.brancode=a.brancode and b.vochtype=a.vochtype and b.vochno=a.vochno) "
+        sSqlString = sSqlString & "left join glaccts" & sYearTag & " c on c.brancode=a.brancode and c.acctcode=a.corrcode) "
+        sSqlString = sSqlString & "left join icitems" & sYearTag & " d on d.itemcode=b.itemcode) "
+        sSqlString = sSqlString & "left join glaccts" & sYearTag & " e on e.brancode=a.brancode and e.acctcode=a.spercode) "
+        sSqlString = sSqlString & "left join icitembrands g on g.brandcode=d.brandcode) "
         ' Cancelled headers and cancelled lines are both excluded. A missing line counts as not
         ' cancelled.
-        sProc = sProc & "where (a.iscancel is null or a.iscancel<=0) and isnull(b.iscancel,0)<=0 and " & _
+        sSqlString = sSqlString & "where (a.iscancel is null or a.iscancel<=0) and isnull(b.iscancel,0)<=0 and " & _
                         "a.brancode=" & Val(brancode.Text) & " "
-        sProc = sProc & "and a.vochtype='" & Replace(vochtype.Text, "'", "''") & "' "
-        sProc = sProc & "and a.vochno='" & Replace(vochno.Text, "'", "''") & "' "
+        sSqlString = sSqlString & "and a.vochtype='" & Replace(vochtype.Text, "'", "''") & "' "
+        sSqlString = sSqlString & "and a.vochno='" & Replace(vochno.Text, "'", "''") & "' "
 
-        dtTable = getdata(dsnCompType, dsnCompStr, sProc)
+        dtTable = getdata(dsnCompType, dsnCompStr, sSqlString)
 
         ' The cursor is reset before the message box so it does not stay busy while the message is
         ' showing.
@@ -309,7 +309,7 @@ Partial Public Class OESLSUpdt
         End With
 
         ' Stays 0 when no row matches the current branch and location.
-        stockqty.Text = Val(0)
+        stockqty.Text = 0
         For i = 0 To mdatatable1.Rows.Count - 1
             If (mdatatable1.Rows(i).Item("brancode") = brancode.Text) And _
                (mdatatable1.Rows(i).Item("locacode") = locacode.Text) Then
@@ -376,17 +376,17 @@ Partial Public Class OESLSUpdt
     End Sub
 
     Private Sub cmdSwBranch_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSwBranch.Click
-        Dim sql As String
+        Dim mbrancode As String
 
         ' The branch can only be switched when AddMode is below 1.
         If AddMode > 0 Then
 
         Else
-            sql = ""
-            sql = HelpShow("brancode", Me.Name, brancode.Text, "brancode", "")
+            mbrancode = ""
+            mbrancode = HelpShow("brancode", Me.Name, brancode.Text, "brancode", "")
             ' A blank result leaves the branch unchanged, and InitReco is not called.
-            If Len(Trim(sql)) > 0 Then
-                brancode.Text = sql
+            If Len(Trim(mbrancode)) > 0 Then
+                brancode.Text = mbrancode
                 InitReco()
 
             End If
