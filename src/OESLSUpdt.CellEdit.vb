@@ -355,10 +355,6 @@ Partial Public Class OESLSUpdt
                         mWtPkng = Val(wtpunit.Text)
 
                         Dim nmsqt As Decimal = 0
-                        Dim nUseQt As Decimal = 0
-                        Dim nPQty As Decimal = 0
-                        Dim nCQty As Decimal = 0
-                        Dim nmpq As Decimal = 0
 
                         nmsqt = calcDiv(mWtPkng, mPackSz)
 
@@ -427,10 +423,6 @@ Partial Public Class OESLSUpdt
                         mWtPkng = Val(wtpunit.Text)
 
                         Dim nmsqt As Decimal = 0
-                        Dim nUseQt As Decimal = 0
-                        Dim nPQty As Decimal = 0
-                        Dim nCQty As Decimal = 0
-                        Dim nmpq As Decimal = 0
 
                         nmsqt = calcDiv(mWtPkng, mPackSz)
 

@@ -108,7 +108,7 @@ Partial Public Class OESLSUpdt
                     vochno.Text = "**NEW**"
                     ' The date goes through sDTDefaultFMT and back, so the picker holds only the
                     ' parts that format keeps.
-                    vochdate.Value = CDate(Format(mCurrDate, sDTDefaultFMT).ToString)
+                    vochdate.Value = CDate(Format(mCurrDate, sDTDefaultFMT))
                 End If
             Else
                 If Len(Trim(vochno.Text)) <> 0 Then
@@ -120,7 +120,7 @@ Partial Public Class OESLSUpdt
                         ' leaves it hidden.
                         isCancel.Visible = IIf(IsDBNull(rs1.Rows(0)("iscancel")), False, IIf(rs1.Rows(0)("iscancel") <= 0, False, True))
                         vochno.Text = IIf(IsDBNull(rs1.Rows(0)("vochno")), "", rs1.Rows(0)("vochno"))
-                        vochdate.Value = CDate(Format(rs1.Rows(0)("vochdate"), sDTDefaultFMT).ToString)
+                        vochdate.Value = CDate(Format(rs1.Rows(0)("vochdate"), sDTDefaultFMT))
                         squoteno.Text = IIf(IsDBNull(rs1.Rows(0)("squoteno")), "", rs1.Rows(0)("squoteno"))
                         corrcode.Text = IIf(IsDBNull(rs1.Rows(0)("corrcode")), "", rs1.Rows(0)("corrcode"))
 
