@@ -1,6 +1,6 @@
 Imports System.Reflection
 
-''' <summary>Issue 6: line entry through the grid's own events, pricing, packing units and totals.</summary>
+''' <summary>Line entry through the grid's own events, pricing, packing units and totals.</summary>
 Public Class LineEntryTests
     Inherits FormTestBase
 

@@ -1,4 +1,4 @@
-''' <summary>Issue 4: the lookup dialog behind Find, the customer box, the grid and Switch Branch.</summary>
+''' <summary>The lookup dialog behind Find, the customer box, the grid and Switch Branch.</summary>
 Public Class LookupTests
     Inherits FormTestBase
 

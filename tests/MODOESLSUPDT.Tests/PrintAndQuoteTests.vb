@@ -1,4 +1,4 @@
-''' <summary>Issue 7: printing and export; issue 8: Pick-Quote.</summary>
+''' <summary>Printing and export, and Pick-Quote.</summary>
 Public Class PrintTests
     Inherits FormTestBase
 

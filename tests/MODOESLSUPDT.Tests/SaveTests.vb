@@ -1,4 +1,4 @@
-''' <summary>Issue 5: save, numbering, ledger posting, undo and cancel.</summary>
+''' <summary>Save, numbering, ledger posting, undo and cancel.</summary>
 Public Class SaveTests
     Inherits FormTestBase
 

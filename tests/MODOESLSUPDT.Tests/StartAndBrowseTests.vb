@@ -1,4 +1,4 @@
-''' <summary>Issues 2 and 3: the program's start, browsing and stock.</summary>
+''' <summary>The program's start, browsing and stock.</summary>
 Public Class StartAndBrowseTests
     Inherits FormTestBase
 
