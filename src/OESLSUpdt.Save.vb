@@ -98,7 +98,7 @@ Partial Public Class OESLSUpdt
                 MsgBox(mQuery & " - " & mErrMessage)
                 Exit Sub
             Else
-                CurRec = 1
+                CurRec = VariantType.Null
             End If
         End If
         If Len(Trim(mErrMessage)) <= 0 Then
@@ -416,8 +416,8 @@ Partial Public Class OESLSUpdt
             MsgBox("Saving Failed ...... " & Trim(mErrMessage))
         Else
             mCurrDate = vochdate.Value
-            AddMode = 0
-            CurRec = 1
+            AddMode = VariantType.Empty
+            CurRec = VariantType.Null
             RefrForm()
             ActiForm()
         End If
