@@ -11,8 +11,6 @@ Partial Public Class OESLSUpdt
     ''' </summary>
     Private Function ConvertToHtmlFile_with_Images() As String
 
-        Dim htmlFilePath As String = ""
-
         Dim mfields, mfields1 As String
 
         'Create a StringBuilder Object
